@@ -23,8 +23,8 @@ Public Class Form1Tests
         Using f = ShownForm1()
             Assert.Equal({"一号", "二号"}, f.ComboBox1.Items.Cast(Of String)())
             f.ComboBox1.SelectedIndex = 1
-            Assert.Equal("ftp://two/", Field(f, "FtpServer").GetValue(f))
-            Assert.Equal("http://two/", Field(f, "Url").GetValue(f))
+            Assert.Equal("ftp://two/", Field("FtpServer").GetValue(f))
+            Assert.Equal("http://two/", Field("Url").GetValue(f))
         End Using
     End Sub
 
@@ -91,7 +91,7 @@ Public Class Form1Tests
     Public Sub TickingCopyPutsTheGatheredLinksOnTheClipboard()
         NewWorkingFolder()
         Using f = ShownForm1()
-            Field(f, "Link").SetValue(f, Links)
+            Field("Link").SetValue(f, Links)
             f.CheckBox2.Checked = False
             Clipboard.SetText("before")
             f.CheckBox2.Checked = True
@@ -103,7 +103,7 @@ Public Class Form1Tests
     Public Sub TickingSaveAppendsTheGatheredLinksToATimestampFile()
         NewWorkingFolder()
         Using f = ShownForm1()
-            Field(f, "Link").SetValue(f, Links)
+            Field("Link").SetValue(f, Links)
             f.CheckBox1.Checked = True
             Dim saved = Assert.Single(IO.Directory.GetFiles(".", "*.txt"))
             Assert.Matches("^\d{21}\.txt$", IO.Path.GetFileName(saved))
@@ -117,7 +117,7 @@ Public Class Form1Tests
         Using f = ShownForm1()
             f.ListBox1.Items.Clear()
             f.ListBox1.Items.AddRange({"正在上传第 1 张图片，共 1 张...", "╔本地文件名：a.png << 双击打开"})
-            Field(f, "FileAllAddress").SetValue(f, New String() {Nothing, "/pictures/a.png"})
+            Field("FileAllAddress").SetValue(f, New String() {Nothing, "/pictures/a.png"})
             Dim printed = NativeOutput(
                 Sub()
                     For Each line In {1, 0}

@@ -30,7 +30,7 @@ Module TestSupport
         Return f
     End Function
 
-    Function Field(f As EvvaLix.Form1, name As String) As FieldInfo
+    Function Field(name As String) As FieldInfo
         Return GetType(EvvaLix.Form1).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance)
     End Function
 
