@@ -69,7 +69,8 @@ Public Class Form1
                     ' judged only by the size check below.
                     On Error Resume Next
                     ' With CheckBox3 unchecked, a size mismatch causes exactly one more attempt
-                    ' and the loop ends. With it checked, the loop repeats until the sizes match.
+                    ' and the loop ends. With it checked, the loop repeats until the sizes match
+                    ' or the batch is cancelled.
                     Do
                         UploadSwitch = False
                         UploadFileSize = 0
@@ -89,7 +90,7 @@ Public Class Form1
                                 UploadFileInBackground(FtpServer + UpFileName, FilePath)
                             End If
                         End If
-                    Loop Until UploadSwitch = False
+                    Loop Until UploadSwitch = False Or CancelSwitch = True
                     ListBox1.Items.Add("║上传文件名：" & UpFileName & " << 双击打开")
                     ListBox1.SelectedIndex = ListBox1.Items.Count - 1
                     ReDim Preserve FileAllAddress(ListBox1.SelectedIndex)
@@ -146,10 +147,12 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' This releases the wait loop in UploadFileInBackground if the form closes mid-upload.
+    ''' This releases the wait loop in UploadFileInBackground if the form closes mid-upload, and
+    ''' stops the batch after the current file as a cancel does.
     ''' </summary>
     Private Sub Form1_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
         Finish = True
+        CancelSwitch = True
     End Sub
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

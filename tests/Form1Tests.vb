@@ -83,6 +83,23 @@ Public Class Form1Tests
             Assert.DoesNotContain("正在上传第 2 张图片，共 2 张...", f.ListBox1.Items.Cast(Of String)())
             Assert.Equal("浏览 / 上传", f.Button1.Text)
         End Using
+        ' Under Mono every upload fails the size check, so with 无限重试上传 ticked only 取消, or closing
+        ' the window, ends the retries. Ten seconds after either the test unticks the box itself.
+        For Each stopUpload As Action(Of EvvaLix.Form1) In {Sub(form As EvvaLix.Form1) form.Button1.PerformClick(), Sub(form As EvvaLix.Form1) form.Close()}
+            Dim stopped As Date = Nothing
+            Dim retried = UploadTwoImages(
+                Sub(form)
+                    form.CheckBox3.Checked = stopped = Nothing OrElse Now < stopped.AddSeconds(10)
+                    If form.Button1.Text = "取消" AndAlso stopped = Nothing Then
+                        stopped = Now
+                        stopUpload(form)
+                    End If
+                End Sub)
+            Using retried.Item1
+                Assert.True(Now < stopped.AddSeconds(10), "the retries went on after the stop")
+                Assert.DoesNotContain(retried.Item2, Function(arrived) arrived.EndsWith(".jpg"))
+            End Using
+        Next
     End Sub
 
     Private Const Links As String = "http://127.0.0.1/1.png" & vbCrLf & vbCrLf
