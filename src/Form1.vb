@@ -225,6 +225,8 @@ Public Class Form1
     End Sub
 
     Private Sub UploadfileCallback(ByVal sender As Object, ByVal e As System.Net.UploadFileCompletedEventArgs)
+        ' An upload that ends in an error fails the size check even when every byte was sent.
+        If e.Error IsNot Nothing Then UploadFileSize = "失败"
         Finish = True
     End Sub
 
