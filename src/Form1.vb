@@ -50,8 +50,8 @@ Public Class Form1
                     FilePath = FileArray(i)
                     Ext = Path.GetExtension(FilePath)
                     FileName = Path.GetFileName(FilePath)
-                    Dim aa As System.IO.FileInfo
-                    aa = My.Computer.FileSystem.GetFileInfo(FilePath)
+                    Dim LocalFile As System.IO.FileInfo
+                    LocalFile = My.Computer.FileSystem.GetFileInfo(FilePath)
                     ListBox1.Items.Add("正在上传第 " & i + 1 & " 张图片，共 " & FileArray.Length & " 张...")
                     ListBox1.Items.Add("╔本地文件名：" & FileName & " << 双击打开")
                     ListBox1.SelectedIndex = ListBox1.Items.Count - 1
@@ -59,7 +59,7 @@ Public Class Form1
                     ' item. Only the file-name lines get an entry; other positions stay empty.
                     ReDim Preserve FileAllAddress(ListBox1.SelectedIndex)
                     FileAllAddress(ListBox1.SelectedIndex) = FilePath
-                    ListBox1.Items.Add("║本地文件大小：" & aa.Length & " Byte")
+                    ListBox1.Items.Add("║本地文件大小：" & LocalFile.Length & " Byte")
                     ListBox1.SelectedIndex = ListBox1.Items.Count - 1
                     ' The remote name is 14 date-time digits plus 7 fractional-second digits, so
                     ' 21 digits, followed by the original extension such as ".png".
