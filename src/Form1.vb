@@ -169,14 +169,14 @@ Public Class Form1
         If SettingexistsINI Then
             ' The loop below runs from Server1 to ServerN, where N is ServerNumber. Each section
             ' supplies ServerName, FtpServer and Url.
-            ServerNumber = GetINIAndWriteINI.GetINI("ServerNumber", "Value", "", ("." + "\imageup.ini"))
+            ServerNumber = GetINIAndWriteINI.GetINI("ServerNumber", "Value", "", ".\imageup.ini")
             ServerNumber += 1
             For i As Double = 1 To ServerNumber - 1
-                ComboBox1.Items.Add(GetINIAndWriteINI.GetINI("Server" & i, "ServerName", "", ("." + "\imageup.ini")))
+                ComboBox1.Items.Add(GetINIAndWriteINI.GetINI("Server" & i, "ServerName", "", ".\imageup.ini"))
                 ReDim Preserve FtpServers(i)
                 ReDim Preserve Urls(i)
-                FtpServers(i) = GetINIAndWriteINI.GetINI("Server" & i, "FtpServer", "", ("." + "\imageup.ini"))
-                Urls(i) = GetINIAndWriteINI.GetINI("Server" & i, "Url", "", ("." + "\imageup.ini"))
+                FtpServers(i) = GetINIAndWriteINI.GetINI("Server" & i, "FtpServer", "", ".\imageup.ini")
+                Urls(i) = GetINIAndWriteINI.GetINI("Server" & i, "Url", "", ".\imageup.ini")
             Next
         End If
     End Sub
