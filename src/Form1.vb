@@ -188,12 +188,11 @@ Public Class Form1
             ByVal nShowCmd As Integer) As Integer
     Private Sub ListBox1_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListBox1.DoubleClick
         On Error Resume Next
-        Dim rtn As Integer
         ' If the line has no stored path or its index is past the array, FileOpenAddress ends up
         ' empty and nothing opens.
         Dim FileOpenAddress As String = FileAllAddress(ListBox1.SelectedIndex)
         If FileOpenAddress <> "" Then
-            rtn = ShellExecute(0, "Open", FileOpenAddress, Nothing, Nothing, 1)
+            ShellExecute(0, "Open", FileOpenAddress, Nothing, Nothing, 1)
         End If
     End Sub
 
@@ -231,11 +230,11 @@ Public Class Form1
     End Sub
 
     Private Sub 博客ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 博客ToolStripMenuItem.Click
-        Dim rtn As Integer = ShellExecute(0, "Open", "http://www.blog-site.example/blog/", Nothing, Nothing, 1)
+        ShellExecute(0, "Open", "http://www.blog-site.example/blog/", Nothing, Nothing, 1)
     End Sub
 
     Private Sub 论坛ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 论坛ToolStripMenuItem.Click
-        Dim rtn As Integer = ShellExecute(0, "Open", "http://bbs.forum-site.example/", Nothing, Nothing, 1)
+        ShellExecute(0, "Open", "http://bbs.forum-site.example/", Nothing, Nothing, 1)
     End Sub
 
     Private Sub 帮助ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 帮助ToolStripMenuItem.Click
