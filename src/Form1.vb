@@ -26,7 +26,7 @@ Public Class Form1
     Private Link As String
 
 
-    Private Sub ComboBox1_SelectedIndexChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
+    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
         ' FtpServers and Urls are filled from index 1 in Form1_Load, so combo item n maps to INI
         ' section Server(n+1) and index 0 is never used.
         FtpServer = FtpServers(ComboBox1.SelectedIndex + 1)
